@@ -27,6 +27,18 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub CompressedPageSendsASmallerField()
+        Dim regular As New Browser
+        regular.Open("RegularViewstate.aspx")
+        Dim compressed As New Browser
+        compressed.Open("CompressedViewstate.aspx")
+        Assert.InRange(compressed.Field("__COMPRESSEDVIEWSTATE").Length, 1, regular.Field("__VIEWSTATE").Length - 1)
+        Dim browser As Browser = RunGridJobs("CompressedViewstate.aspx")
+        Assert.Equal("", browser.Field("__VIEWSTATE"))
+        Assert.NotEqual("", browser.Field("__COMPRESSEDVIEWSTATE"))
+    End Sub
+
+    <Fact>
     Public Sub AnthemPageRunsOnTheDefaultProvider()
         Dim browser As Browser = RunGridJobs("AnthemViewstate.aspx")
         Assert.False(browser.StateHolds("Eastwick"))
