@@ -1,8 +1,14 @@
 #!/bin/bash
-# Builds the site and serves it at http://127.0.0.1:8080/: fastcgi-mono-server4 behind nginx.
+# Builds the site, starts PostgreSQL with the database of the SqlServer page (web.config's
+# ViewStateDatabase), and serves the site at http://127.0.0.1:8080/: fastcgi-mono-server4 behind nginx.
 set -e
 cd "$(dirname "$0")"
 dotnet build src/ViewStateStorageExamples.vbproj
+service postgresql start
+admin() { (cd / && runuser -u postgres -- psql -qtAc "$1"); }
+[ "$(admin "SELECT 1 FROM pg_roles WHERE rolname = 'viewstate'")" = 1 ] || admin "CREATE ROLE viewstate LOGIN PASSWORD 'viewstate'"
+[ "$(admin "SELECT 1 FROM pg_database WHERE datname = 'viewstate'")" = 1 ] || admin "CREATE DATABASE viewstate OWNER viewstate"
+PGPASSWORD=viewstate psql -q -h 127.0.0.1 -U viewstate -d viewstate -f src/App_Data/ViewState.sql
 run=/tmp/viewstatestorageexamples
 mkdir -p $run
 pkill -f "fastcgi-mono-server4.*127.0.0.1:9000" || true

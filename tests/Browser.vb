@@ -57,7 +57,7 @@ Public Class Browser
         Return _fields.Values.Any(Function(value) value.Contains(text) OrElse Decoded(value).Contains(text))
     End Function
 
-    Private Shared Function Decoded(ByVal value As String) As String
+    Public Shared Function Decoded(ByVal value As String) As String
         Dim bytes(value.Length) As Byte
         Dim count As Integer
         If Not Convert.TryFromBase64String(value, bytes, count) Then Return ""

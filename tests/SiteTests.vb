@@ -1,3 +1,5 @@
+Imports Npgsql
+
 ''' <summary>
 ''' Runs each job through the site started by start.sh, as a browser would.
 ''' </summary>
@@ -39,9 +41,23 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub SqlServerPageKeepsTheStateInTheTable()
+        Dim browser As Browser = RunGridJobs("SqlserverViewstate.aspx")
+        Assert.Equal("", browser.Field("__VIEWSTATE"))
+        Assert.False(browser.StateHolds("Eastwick"))
+        Using connection As New NpgsqlConnection("Host=127.0.0.1;Database=viewstate;Username=viewstate;Password=viewstate")
+            connection.Open()
+            Dim command As New NpgsqlCommand("SELECT State FROM ViewState WHERE Id = @Id", connection)
+            command.Parameters.AddWithValue("Id", browser.Field("__VIEWSTATE_SQLKEY"))
+            Assert.Contains("Eastwick", Browser.Decoded(CStr(command.ExecuteScalar())))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnthemPageRunsOnTheDefaultProvider()
         Dim browser As Browser = RunGridJobs("AnthemViewstate.aspx")
         Assert.False(browser.StateHolds("Eastwick"))
+        Assert.NotEqual("", browser.Field("__VIEWSTATE_SESSIONKEY"))
     End Sub
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.Configuration
-
 Namespace Global.System.Web.UI.ViewStateStorage
 
     ''' <summary>
