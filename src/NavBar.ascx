@@ -1,5 +1,5 @@
 <%@ Control Inherits="ViewStateStorageExamples.NavBar" %>
-<asp:Menu ID="NavMenu" runat="server" Orientation="Horizontal">
+<asp:Menu ID="NavMenu" runat="server" Orientation="Horizontal" StaticMenuItemStyle-HorizontalPadding="6px">
     <Items>
         <asp:MenuItem Text="Home" NavigateUrl="~/Default.aspx" />
         <asp:MenuItem Text="Regular" NavigateUrl="~/RegularViewstate.aspx" />
