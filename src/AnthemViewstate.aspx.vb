@@ -55,6 +55,7 @@ Partial Class AnthemViewstate
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The source is set on every request so the callback handlers can rebind. On postback the
         ' rows come back from view state instead of being bound here.
+        EmployeeData.Tables(0).DefaultView.Sort = PrevSortExpression
         EmployeeGrid.DataSource = EmployeeData.Tables(0).DefaultView
         If Not IsPostBack Then
             EmployeeGrid.DataBind()
@@ -109,7 +110,7 @@ Partial Class AnthemViewstate
             grid.CurrentPageIndex -= 1
         End If
         'rebind the data
-        grid.DataSource = EmployeeData
+        grid.DataSource = EmployeeData.Tables(0).DefaultView
         ' The grid must be rebound after the page index change so the callback shows the adjusted
         ' page.
         grid.DataBind()

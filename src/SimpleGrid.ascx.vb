@@ -45,6 +45,7 @@ Partial Class SimpleGrid
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The source is set on every request so the event handlers can rebind. On postback the
         ' rows are rebuilt from view state instead.
+        EmployeeData.Tables(0).DefaultView.Sort = PrevSortExpression
         EmployeeGrid.DataSource = EmployeeData.Tables(0).DefaultView
         If Not IsPostBack Then
             EmployeeGrid.DataBind()
@@ -93,7 +94,7 @@ Partial Class SimpleGrid
             grid.CurrentPageIndex -= 1
         End If
         'rebind the data
-        grid.DataSource = EmployeeData
+        grid.DataSource = EmployeeData.Tables(0).DefaultView
         grid.DataBind()
     End Sub
 

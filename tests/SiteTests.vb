@@ -87,26 +87,25 @@ Public Class SiteTests
         browser.Click("City")
         Assert.Equal("Ashford", browser.Cities()(0))
 
-        'the sort is not kept across postbacks, so edits start from a new view
-        browser.Open(page)
+        'edits, pages and deletes keep to the sorted order
         browser.Click("Edit", "Easton")
         browser.Type("Easton", "Eastwick")
         browser.Type("Leads the buying team.", "Runs purchasing.")
         browser.Click("Update")
         Assert.Equal(0, browser.TextBoxCount)
-        Assert.Contains("Runs purchasing.", browser.DataRows()(1))
+        Assert.Contains("Runs purchasing.", browser.DataRows()(4))
         browser.Click("Edit", "Kelby")
         Assert.Equal(7, browser.TextBoxCount)
         browser.Click("Cancel")
         Assert.Equal(0, browser.TextBoxCount)
         browser.Click("Delete", "Kelby")
-        Assert.DoesNotContain("Kelby", browser.Cities())
+        Assert.Equal("Norbury", browser.Cities()(9))
 
         browser.Click("2")
-        Assert.Equal({"Cresswell"}, browser.Cities())
-        browser.Click("Delete", "Cresswell")
+        Assert.Equal({"Wetherby"}, browser.Cities())
+        browser.Click("Delete", "Wetherby")
         Assert.Equal(10, browser.Cities().Length)
-        Assert.Equal({"Norbury", "Eastwick"}, browser.Cities().Take(2))
+        Assert.Equal({"Ashford", "Brampton"}, browser.Cities().Take(2))
         Return browser
     End Function
 
